@@ -4,6 +4,7 @@ Imports System.Reflection
 Public Class PruebasForm1
 
     Private ReadOnly carpeta As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    Private ReadOnly salida As String = Path.Combine(carpeta, "salida.csv")
 
     Private Function Fichero(nombre As String, ParamArray lineas() As String) As String
         Dim ruta As String = Path.Combine(carpeta, nombre)
@@ -32,17 +33,17 @@ Public Class PruebasForm1
     <Fact>
     Public Sub EspanolPasaAIngles()
         Dim entrada As String = Fichero("datos.csv", "a;b", "1,5;2", "3,25;4")
-        Dim vistos = Dialogos.Convertir(entrada, Path.Combine(carpeta, "salida.csv"))
+        Dim vistos = Dialogos.Convertir(entrada, salida)
         Assert.Equal({"Elige el archivo csv: ", "Guardar fichero csv: datosEN.csv", "Fichero guardado"}, vistos)
-        Assert.Equal({"a,b", "1.5,2", "3.25,4"}, File.ReadAllLines(Path.Combine(carpeta, "salida.csv")))
+        Assert.Equal({"a,b", "1.5,2", "3.25,4"}, File.ReadAllLines(salida))
     End Sub
 
     <Fact>
     Public Sub InglesPasaAEspanol()
         Dim entrada As String = Fichero("datos.csv", "a,b,c", "1.5,2")
-        Dim vistos = Dialogos.Convertir(entrada, Path.Combine(carpeta, "salida.csv"))
+        Dim vistos = Dialogos.Convertir(entrada, salida)
         Assert.Equal({"Elige el archivo csv: ", "Guardar fichero csv: datosES.csv", "Fichero guardado"}, vistos)
-        Assert.Equal({"a;b;c", "1,5;2"}, File.ReadAllLines(Path.Combine(carpeta, "salida.csv")))
+        Assert.Equal({"a;b;c", "1,5;2"}, File.ReadAllLines(salida))
     End Sub
 
     ' Las líneas van separadas por "|".
@@ -51,10 +52,10 @@ Public Class PruebasForm1
     <InlineData("preciosES.csv", "1.5,2", "preciosESEN.csv", "1.5.2")>
     <InlineData("precios.csv", "1.5", "preciosES.csv", "1,5")>
     <InlineData("precios.csv", "a;b|1.5,2", "preciosEN.csv", "a,b|1.5.2")>
-    Public Sub DecideElSufijoOSiNoLaPrimeraLinea(nombre As String, lineas As String, ofrecido As String, salida As String)
-        Dim vistos = Dialogos.Convertir(Fichero(nombre, lineas.Split("|")), Path.Combine(carpeta, "salida.csv"))
+    Public Sub DecideElSufijoOSiNoLaPrimeraLinea(nombre As String, lineas As String, ofrecido As String, convertidas As String)
+        Dim vistos = Dialogos.Convertir(Fichero(nombre, lineas.Split("|")), salida)
         Assert.Equal("Guardar fichero csv: " & ofrecido, vistos(1))
-        Assert.Equal(salida.Split("|"), File.ReadAllLines(Path.Combine(carpeta, "salida.csv")))
+        Assert.Equal(convertidas.Split("|"), File.ReadAllLines(salida))
     End Sub
 
     <Fact>
