@@ -22,8 +22,9 @@ Public Class Form1
 
     End Sub
     Private Sub procesafichero(ByVal fichero As String)
+        Dim trIN As TextReader = Nothing
         Try
-            Dim trIN As TextReader = New StreamReader(fichero, Encoding.Default)
+            trIN = New StreamReader(fichero, Encoding.Default)
             Dim tw As New StringWriter
             Dim idioma As String = "ES"
             Dim i As Integer = 3
@@ -88,6 +89,7 @@ Public Class Form1
             tw.Close()
 
         Catch ex As Exception
+            If trIN IsNot Nothing Then trIN.Close()
             MsgBox(ex.Message)
 
         End Try
