@@ -96,7 +96,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub btnAbriEpw_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         leercsv()
     End Sub
 
